@@ -209,6 +209,13 @@ Partial Public Class frmZoom
 
     End Sub
 
+    Private Sub PictureBox1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+
+        ' Remembers where the drag starts; PictureBox1_MouseMove pans from it.
+        m_PanStartPoint = New Point(e.X, e.Y)
+
+    End Sub
+
     Private Sub PictureBox1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
 
         ' Only a left-button drag pans.
