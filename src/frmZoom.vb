@@ -86,7 +86,7 @@ Partial Public Class frmZoom
 
                     ' Appends a comma-terminated hash to Form1.hashfile.
                     My.Computer.FileSystem.WriteAllText(Form1.hashfile, Form1.md5image(newImg) & ",", True) 'hash for later image removal
-                    newImg = Nothing
+                    newImg.Dispose()
                     Form1.denied += 1
 
 
@@ -98,7 +98,7 @@ Partial Public Class frmZoom
                         PictureBox1.Image = CType(Form1.FlowLayoutPanel1.Controls(i + 1).Controls(0), PictureBox).Image
                         PictureBox1.Tag = CType(Form1.FlowLayoutPanel1.Controls(i + 1).Controls(0), PictureBox).Tag
                         Label3.Text = Form1.FlowLayoutPanel1.Controls(i + 1).Tag.ToString.Split("|")(3)
-                        Form1.FlowLayoutPanel1.Controls.Remove(Form1.FlowLayoutPanel1.Controls(i))
+                        Form1.FlowLayoutPanel1.Controls(i).Dispose()
                         setImage()
                         Me.Focus()
                         Panel1.Focus()
@@ -108,7 +108,7 @@ Partial Public Class frmZoom
 
                     Else
 
-                        Form1.FlowLayoutPanel1.Controls.Remove(Form1.FlowLayoutPanel1.Controls(i))
+                        Form1.FlowLayoutPanel1.Controls(i).Dispose()
                         ' The last item has no successor, so the window closes, even if earlier
                         ' items remain.
                         Me.Close()
@@ -144,10 +144,10 @@ Partial Public Class frmZoom
             PictureBox1.Dock = DockStyle.None
             PictureBox1.Cursor = Cursors.Hand
             PictureBox1.Location = New System.Drawing.Point(0, 0)
-            TrackBar1.Value = 1
             ' Holds the unscaled size that the slider multiplies. For example, 400x300 at value 3
-            ' becomes 1200x900.
+            ' becomes 1200x900. It is stored first, since setting the value resizes the box from it.
             TrackBar1.Tag = PictureBox1.Size
+            TrackBar1.Value = 1
             TrackBar1.Visible = True
             Panel1.AutoScrollPosition = New Point(0, 0)
             Panel1.AutoScrollMinSize = PictureBox1.Size
@@ -176,8 +176,8 @@ Partial Public Class frmZoom
         If Button4.Text = "Fit Window" Then
 
             PictureBox1.SizeMode = PictureBoxSizeMode.AutoSize
-            TrackBar1.Value = 1
             TrackBar1.Tag = PictureBox1.Size
+            TrackBar1.Value = 1
             PictureBox1.Location = New System.Drawing.Point(0, 0)
 
             Panel1.AutoScrollPosition = New Point(0, 0)
@@ -412,6 +412,7 @@ Partial Public Class frmZoom
             dataStream = objResponse.GetResponseStream()
 
             sResponseMessage = New StreamReader(dataStream).ReadToEnd
+            objResponse.Close()
 
             ProgressBar1.Value = 9
 
@@ -487,9 +488,9 @@ Partial Public Class frmZoom
 
                     Dim newItem As Image = CType(Form1.FlowLayoutPanel1.Controls(i).Controls(0), PictureBox).Image
                     My.Computer.FileSystem.WriteAllText(Form1.hashfile, Form1.md5image(newItem) & ",", True) 'hash for later image removal
-                    newItem = Nothing
+                    newItem.Dispose()
 
-                    Form1.FlowLayoutPanel1.Controls.RemoveAt(i)
+                    Form1.FlowLayoutPanel1.Controls(i).Dispose()
 
                     Form1.denied += 1
 
@@ -514,6 +515,8 @@ Partial Public Class frmZoom
             MessageBox.Show(ex.ToString, "/b/rowser", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             Form1.FlowLayoutPanel1.ResumeLayout()
+            Form1.Cursor = Cursors.Default
+            Me.Close()
 
         End Try
 

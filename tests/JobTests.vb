@@ -306,10 +306,21 @@ Public Class JobTests
         raise(zoom.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 50, 60, 0))
         Assert.Equal(New Point(-50, -40), zoom.Panel1.AutoScrollPosition)
 
+        ' the next image comes at its own size, and the slider multiplies that
+        zoom.Button8.PerformClick()
+        Assert.Equal(New Size(200, 300), zoom.PictureBox1.Size)
+        zoom.TrackBar1.Value = 2
+        Assert.Equal(New Size(400, 600), zoom.PictureBox1.Size)
+
         raise(zoom.PictureBox1, "OnDoubleClick", EventArgs.Empty)
         Assert.Equal(PictureBoxSizeMode.Zoom, zoom.PictureBox1.SizeMode)
         Assert.Equal("Full Size", zoom.Button4.Text)
         Assert.False(zoom.TrackBar1.Visible)
+
+        ' full size again, after moving on in fit mode
+        zoom.Button7.PerformClick()
+        zoom.Button4.PerformClick()
+        Assert.Equal(New Size(300, 200), zoom.PictureBox1.Size)
     End Sub
 
     <Fact>
