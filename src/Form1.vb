@@ -122,7 +122,7 @@ Public Class Form1
 
         Dim thumb As PictureBox = CType(sender, PictureBox)
 
-        frmZoom.g = thumb.Tag.ToString.Split("|")(0)
+        frmZoom.imgId = thumb.Tag.ToString.Split("|")(0)
         frmZoom.PictureBox1.Image = thumb.Image
         frmZoom.PictureBox1.Tag = thumb.Tag
         frmZoom.Label3.Text = thumb.Tag.ToString.Split("|")(3)

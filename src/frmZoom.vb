@@ -5,7 +5,7 @@ Imports System.Text
 Imports System.web
 Partial Public Class frmZoom
 
-    Public g As String
+    Public imgId As String
 
     Public Sub New()
         InitializeComponent()
@@ -79,8 +79,8 @@ Partial Public Class frmZoom
 
             For i = 0 To Form1.FlowLayoutPanel1.Controls.Count - 1
 
-                ' Field 0 of a queue item's tag identifies it and is matched against g.
-                If Form1.FlowLayoutPanel1.Controls(i).Tag.ToString.Split("|")(0) = g Then
+                ' Field 0 of a queue item's tag identifies it and is matched against imgId.
+                If Form1.FlowLayoutPanel1.Controls(i).Tag.ToString.Split("|")(0) = imgId Then
 
                     Dim newImg As Image = CType(Form1.FlowLayoutPanel1.Controls(i).Controls(0), PictureBox).Image
 
@@ -94,7 +94,7 @@ Partial Public Class frmZoom
                     ' index down by one.
                     If i < Form1.FlowLayoutPanel1.Controls.Count - 1 Then
 
-                        g = Form1.FlowLayoutPanel1.Controls(i + 1).Tag.ToString.Split("|")(0)
+                        imgId = Form1.FlowLayoutPanel1.Controls(i + 1).Tag.ToString.Split("|")(0)
                         PictureBox1.Image = CType(Form1.FlowLayoutPanel1.Controls(i + 1).Controls(0), PictureBox).Image
                         PictureBox1.Tag = CType(Form1.FlowLayoutPanel1.Controls(i + 1).Controls(0), PictureBox).Tag
                         Label3.Text = Form1.FlowLayoutPanel1.Controls(i + 1).Tag.ToString.Split("|")(3)
@@ -247,9 +247,9 @@ Partial Public Class frmZoom
 
             For Each item As Control In Form1.FlowLayoutPanel1.Controls
 
-                If item.Tag.ToString.Split("|")(0) = g Then
+                If item.Tag.ToString.Split("|")(0) = imgId Then
 
-                    ' Without Exit For, the last matching item wins if several share g; 655 and
+                    ' Without Exit For, the last matching item wins if several share imgId; 655 and
                     ' 742 behave the same.
                     Clipboard.SetText(item.Tag.ToString.Split("|")(2))
 
@@ -273,13 +273,13 @@ Partial Public Class frmZoom
 
             For i = 0 To Form1.FlowLayoutPanel1.Controls.Count - 1
 
-                If Form1.FlowLayoutPanel1.Controls(i).Tag.ToString.Split("|")(0) = g Then
+                If Form1.FlowLayoutPanel1.Controls(i).Tag.ToString.Split("|")(0) = imgId Then
 
                     ' At the end of the queue Next does nothing, as Previous does at the start
                     ' (596).
                     If i < Form1.FlowLayoutPanel1.Controls.Count - 1 Then
 
-                        g = Form1.FlowLayoutPanel1.Controls(i + 1).Tag.ToString.Split("|")(0)
+                        imgId = Form1.FlowLayoutPanel1.Controls(i + 1).Tag.ToString.Split("|")(0)
                         PictureBox1.Image = CType(Form1.FlowLayoutPanel1.Controls(i + 1).Controls(0), PictureBox).Image
                         PictureBox1.Tag = CType(Form1.FlowLayoutPanel1.Controls(i + 1).Controls(0), PictureBox).Tag
 
@@ -308,11 +308,11 @@ Partial Public Class frmZoom
 
             For i = 0 To Form1.FlowLayoutPanel1.Controls.Count - 1
 
-                If Form1.FlowLayoutPanel1.Controls(i).Tag.ToString.Split("|")(0) = g Then
+                If Form1.FlowLayoutPanel1.Controls(i).Tag.ToString.Split("|")(0) = imgId Then
 
                     If i > 0 Then
 
-                        g = Form1.FlowLayoutPanel1.Controls(i - 1).Tag.ToString.Split("|")(0)
+                        imgId = Form1.FlowLayoutPanel1.Controls(i - 1).Tag.ToString.Split("|")(0)
                         PictureBox1.Image = CType(Form1.FlowLayoutPanel1.Controls(i - 1).Controls(0), PictureBox).Image
                         PictureBox1.Tag = CType(Form1.FlowLayoutPanel1.Controls(i - 1).Controls(0), PictureBox).Tag
                         Label3.Text = Form1.FlowLayoutPanel1.Controls(i - 1).Tag.ToString.Split("|")(3)
@@ -339,7 +339,7 @@ Partial Public Class frmZoom
 
             For Each item As Control In Form1.FlowLayoutPanel1.Controls
 
-                If item.Tag.ToString.Split("|")(0) = g Then
+                If item.Tag.ToString.Split("|")(0) = imgId Then
 
                     Clipboard.SetText(item.Tag.ToString.Split("|")(1))
 
@@ -370,7 +370,7 @@ Partial Public Class frmZoom
             Dim ImgUrl As String = ""
 
             For Each item As Control In Form1.FlowLayoutPanel1.Controls
-                If item.Tag.ToString.Split("|")(0) = g Then
+                If item.Tag.ToString.Split("|")(0) = imgId Then
 
                     ImgUrl = item.Tag.ToString.Split("|")(1)
 
@@ -466,7 +466,7 @@ Partial Public Class frmZoom
 
             For Each item As Control In Form1.FlowLayoutPanel1.Controls
 
-                If item.Tag.ToString.Split("|")(0) = g Then
+                If item.Tag.ToString.Split("|")(0) = imgId Then
 
                     imgthread = item.Tag.ToString.Split("|")(2)
 

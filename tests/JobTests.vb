@@ -145,7 +145,7 @@ Public Class JobTests
         Dim thumb As PictureBox = main.FlowLayoutPanel1.Controls(1).Controls(0)
         Dim zoom As frmZoom = open(main, 1)
         Assert.True(zoom.Visible)
-        Assert.Equal(field(thumb, 0), zoom.g)
+        Assert.Equal(field(thumb, 0), zoom.imgId)
         Assert.Same(thumb.Image, zoom.PictureBox1.Image)
         Assert.Equal(thumb.Tag, zoom.PictureBox1.Tag)
         Assert.Equal("Blue", zoom.Label3.Text)
@@ -201,7 +201,7 @@ Public Class JobTests
         Assert.Equal(hash & ",", File.ReadAllText(main.hashfile))
         Assert.Equal(1, main.denied)
         Assert.Equal(3, main.FlowLayoutPanel1.Controls.Count)
-        Assert.Equal(field(main.FlowLayoutPanel1.Controls(0), 0), zoom.g)
+        Assert.Equal(field(main.FlowLayoutPanel1.Controls(0), 0), zoom.imgId)
         Assert.Equal("Blue", zoom.Label3.Text)
         Assert.True(zoom.Visible)
     End Sub
@@ -239,7 +239,7 @@ Public Class JobTests
         Assert.Equal("Red & bold", zoom.Label3.Text)
         zoom.Button8.PerformClick()
         Assert.Equal("Blue", zoom.Label3.Text)
-        Assert.Equal(field(main.FlowLayoutPanel1.Controls(1), 0), zoom.g)
+        Assert.Equal(field(main.FlowLayoutPanel1.Controls(1), 0), zoom.imgId)
         zoom.Button7.PerformClick()
         Assert.Equal("Red & bold", zoom.Label3.Text)
 
