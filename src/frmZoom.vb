@@ -486,9 +486,9 @@ Partial Public Class frmZoom
 
                 If Form1.FlowLayoutPanel1.Controls(i).Tag.ToString.Split("|")(2) = imgthread Then
 
-                    Dim newItem As Image = CType(Form1.FlowLayoutPanel1.Controls(i).Controls(0), PictureBox).Image
-                    My.Computer.FileSystem.WriteAllText(Form1.hashfile, Form1.md5image(newItem) & ",", True) 'hash for later image removal
-                    newItem.Dispose()
+                    Dim newImg As Image = CType(Form1.FlowLayoutPanel1.Controls(i).Controls(0), PictureBox).Image
+                    My.Computer.FileSystem.WriteAllText(Form1.hashfile, Form1.md5image(newImg) & ",", True) 'hash for later image removal
+                    newImg.Dispose()
 
                     Form1.FlowLayoutPanel1.Controls(i).Dispose()
 
@@ -532,11 +532,11 @@ Partial Public Class frmZoom
         Try
 
             PictureBox1.SizeMode = PictureBoxSizeMode.Zoom
-            Dim wicimg As Integer = (CType(TrackBar1.Tag, System.Drawing.Size)).Width
-            Dim hticimg As Integer = (CType(TrackBar1.Tag, System.Drawing.Size)).Height
+            Dim imgWidth As Integer = CType(TrackBar1.Tag, System.Drawing.Size).Width
+            Dim imgHeight As Integer = CType(TrackBar1.Tag, System.Drawing.Size).Height
             ' Size is the stored size times the slider value, with Zoom stretching the image to
             ' fill it.
-            PictureBox1.Size = New Size(wicimg * TrackBar1.Value, hticimg * TrackBar1.Value)
+            PictureBox1.Size = New Size(imgWidth * TrackBar1.Value, imgHeight * TrackBar1.Value)
             Panel1.Focus()
 
         Catch
