@@ -499,10 +499,10 @@ Partial Public Class frmZoom
 
             Form1.FlowLayoutPanel1.ResumeLayout()
 
-            For i As Integer = Form1.aryImageURLs.ToArray.Length - 1 To 0 Step -1
+            For i As Integer = Form1.aryImageURLs.Count - 1 To 0 Step -1
 
                 ' In aryImageURLs the thread link is field 1, unlike field 2 in the panel tags.
-                If Form1.aryImageURLs(i).ToString.Split("|")(1) = imgthread Then
+                If Form1.aryImageURLs(i).Split("|")(1) = imgthread Then
                     Form1.aryImageURLs.RemoveAt(i)
                 End If
 
