@@ -249,8 +249,8 @@ Partial Public Class frmZoom
 
                 If item.Tag.ToString.Split("|")(0) = imgId Then
 
-                    ' Without Exit For, the last matching item wins if several share imgId; 655 and
-                    ' 742 behave the same.
+                    ' Without Exit For, the last matching item wins if several share imgId; the other
+                    ' lookups by imgId behave the same.
                     Clipboard.SetText(item.Tag.ToString.Split("|")(2))
 
                 End If
@@ -275,8 +275,7 @@ Partial Public Class frmZoom
 
                 If Form1.FlowLayoutPanel1.Controls(i).Tag.ToString.Split("|")(0) = imgId Then
 
-                    ' At the end of the queue Next does nothing, as Previous does at the start
-                    ' (596).
+                    ' At the end of the queue Next does nothing, as Previous does at the start.
                     If i < Form1.FlowLayoutPanel1.Controls.Count - 1 Then
 
                         imgId = Form1.FlowLayoutPanel1.Controls(i + 1).Tag.ToString.Split("|")(0)
@@ -416,8 +415,8 @@ Partial Public Class frmZoom
 
             ProgressBar1.Value = 9
 
-            ' Keeps the text before the first "'>link</a>", then 699 takes what follows the last
-            ' single quote. For example, "<a href='A'>link</a>" yields A.
+            ' Keeps the text before the first "'>link</a>", then the next line takes what follows
+            ' the last single quote. For example, "<a href='A'>link</a>" yields A.
             sResponseMessage = Split(sResponseMessage, "'>link</a>")(0)
 
             sResponseMessage = sResponseMessage.Substring(sResponseMessage.LastIndexOf("'") + 1)
@@ -480,8 +479,8 @@ Partial Public Class frmZoom
             ' it too.
             Form1.FlowLayoutPanel1.SuspendLayout()
 
-            ' Walks backwards so RemoveAt never shifts an index not yet visited; 768 does the
-            ' same.
+            ' Walks backwards so a removal never shifts an index not yet visited; the
+            ' aryImageURLs loop below does the same.
             For i As Integer = Form1.FlowLayoutPanel1.Controls.Count - 1 To 0 Step -1
 
                 If Form1.FlowLayoutPanel1.Controls(i).Tag.ToString.Split("|")(2) = imgthread Then
