@@ -1,8 +1,8 @@
-Imports System.net
-Imports System.io
-Imports System.text.RegularExpressions
+Imports System.Net
+Imports System.IO
+Imports System.Text.RegularExpressions
 Imports System.Security.Cryptography
-Imports System.web
+Imports System.Web
 Public Class Form1
 
     ' Hashes of saved and denied images, each followed by a comma; their images are not queued again.

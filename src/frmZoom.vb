@@ -1,8 +1,8 @@
-Imports System.net
-Imports System.io
-Imports System.text.RegularExpressions
+Imports System.Net
+Imports System.IO
+Imports System.Text.RegularExpressions
 Imports System.Text
-Imports System.web
+Imports System.Web
 Partial Public Class frmZoom
 
     Public imgId As String
